@@ -1,0 +1,28 @@
+Imports System.Net
+Imports NETSDKDLL_DOTNET
+
+Public Class StartTests
+
+    <Fact>
+    Public Sub StartLogsInShowsThePanelsLoadsMotionAndReleasesAtExit()
+        WeTransFunc.flagLogin = False
+        Dim window As MenuSetting = Start()
+        Try
+            Assert.True(WaitFor(Function() WeTransFunc.flagLogin))
+            Dim tabs As TabControl = Find(Of TabControl)("TabControl1", window)
+            Assert.Equal(New Control() {WeTransFunc.netpanel, WeTransFunc.vencodePanel, WeTransFunc.motionpanel},
+                         tabs.TabPages.Cast(Of TabPage)().Select(Function(page) page.Controls(0)))
+            Assert.NotEqual("", Find(Of TextBox)("TextBox1").Text)
+            WeTransFunc.nRealDataHandle = 7
+            WeTransFunc.OnReadDataCallBack(7, 0, IntPtr.Zero, 100, New FRAME_EXTDATA())
+            Assert.Equal(1, PLAYERDLL.Frames(1))
+        Finally
+            Close(window)
+        End Try
+        ' At exit the player is released and the SDK cleaned up: no more snapshot page.
+        Assert.Empty(PLAYERDLL.Frames)
+        Dim snapshot As WebRequest = WebRequest.Create("http://127.0.0.1:8081/cgi-bin/snapshot.cgi?loginuse=admin&loginpas=1234")
+        snapshot.Timeout = 500
+        Assert.ThrowsAny(Of WebException)(Function() snapshot.GetResponse())
+    End Sub
+End Class
