@@ -85,6 +85,7 @@ Public Class motionPanel
             xml1.GetElementsByTagName("MotionDetectAlarm").Item(0).Attributes("BlockConfig").InnerText = motionBlock
             xml1.GetElementsByTagName("MotionDetectAlarm").Item(0).Attributes("NightStartTime").InnerText = DateTimePicker1.Value.Hour.ToString() & ":" & DateTimePicker1.Value.Minute.ToString() & ":00"
             xml1.GetElementsByTagName("MotionDetectAlarm").Item(0).Attributes("NightEndTime").InnerText = DateTimePicker2.Value.Hour.ToString() & ":" & DateTimePicker2.Value.Minute.ToString() & ":00"
+            rispRecv = False
             Call NETSDKDLL_DOTNET.NETSDKDLL.IP_NET_DVR_SetDVRConfig(WeTransFunc.nLoginHandle, 822, 0, xml1.OuterXml, xml1.OuterXml.Length())
 
             Dim ck As New Thread(AddressOf checkRisp)
@@ -263,8 +264,8 @@ Public Class motionPanel
 
         Dim tX As Integer
         Dim tY As Integer
-        tX = ((((motionY - 1) * e.X) / PictureBox1.Width))
-        tY = ((((motionX - 1) * e.Y) / PictureBox1.Height))
+        tX = motionY * e.X \ PictureBox1.Width
+        tY = motionX * e.Y \ PictureBox1.Height
 
         Dim p As Integer
 

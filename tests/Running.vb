@@ -15,6 +15,7 @@ Module Running
         "NightStartTime=""21:30:00"" NightEndTime=""24:00:00"" />"
 
     Private ui As Thread
+    Private window As MenuSetting
 
     ''' <summary>MenuSetting.Main on a thread of its own; back once the motion panel shows its picture.</summary>
     Public Function Start() As MenuSetting
@@ -23,10 +24,13 @@ Module Running
         ui.SetApartmentState(ApartmentState.STA)
         ui.Start()
         WaitFor(Function() WeTransFunc.motionpanel IsNot last AndAlso Find(Of PictureBox)("PictureBox1").BackgroundImage IsNot Nothing)
-        Return WeTransFunc.motionpanel.FindForm()
+        ' As a user does, on the motion panel's tab.
+        window = WeTransFunc.motionpanel.FindForm()
+        OnUI(Sub() Find(Of TabControl)("TabControl1", window).SelectedIndex = 2)
+        Return window
     End Function
 
-    Public Sub Close(ByVal window As Form)
+    Public Sub Close()
         OnUI(Sub() window.Close())
         ui.Join()
     End Sub
@@ -48,8 +52,9 @@ Module Running
         Return CType(If(parent, WeTransFunc.motionpanel).Controls.Find(name, True)(0), T)
     End Function
 
+    ''' <summary>On the window's own thread, where its controls are made.</summary>
     Public Sub OnUI(ByVal action As Action)
-        WeTransFunc.motionpanel.Invoke(action)
+        window.Invoke(action)
     End Sub
 
     Public Function WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Double = 5) As Boolean

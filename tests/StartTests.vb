@@ -17,7 +17,7 @@ Public Class StartTests
             WeTransFunc.OnReadDataCallBack(7, 0, IntPtr.Zero, 100, New FRAME_EXTDATA())
             Assert.Equal(1, PLAYERDLL.Frames(1))
         Finally
-            Close(window)
+            Close()
         End Try
         ' At exit the player is released and the SDK cleaned up: no more snapshot page.
         Assert.Empty(PLAYERDLL.Frames)
