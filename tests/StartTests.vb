@@ -13,6 +13,7 @@ Public Class StartTests
             Assert.Equal(New Control() {WeTransFunc.netpanel, WeTransFunc.vencodePanel, WeTransFunc.motionpanel},
                          tabs.TabPages.Cast(Of TabPage)().Select(Function(page) page.Controls(0)))
             Assert.NotEqual("", Find(Of TextBox)("TextBox1").Text)
+            Assert.NotNull(Find(Of PictureBox)("PictureBox1").BackgroundImage)
             WeTransFunc.nRealDataHandle = 7
             WeTransFunc.OnReadDataCallBack(7, 0, IntPtr.Zero, 100, New FRAME_EXTDATA())
             Assert.NotEmpty(PLAYERDLL.Frames)
