@@ -43,8 +43,10 @@ Module Running
 
     Public Sub Reload()
         Dim picture As PictureBox = Find(Of PictureBox)("PictureBox1")
-        OnUI(Sub() picture.BackgroundImage = Nothing)
-        OnUI(Sub() WeTransFunc.motionpanel.init())
+        OnUI(Sub()
+                 picture.BackgroundImage = Nothing
+                 WeTransFunc.motionpanel.init()
+             End Sub)
         WaitFor(Function() picture.BackgroundImage IsNot Nothing)
     End Sub
 
@@ -80,7 +82,7 @@ Module Running
     Public Function Blocks(ByVal rows As Integer, ByVal columns As Integer) As String
         Dim drawn As String = ""
         OnUI(Sub()
-                 Dim img As Bitmap = WeTransFunc.motionpanel.Controls.Find("PictureBox1", True)(0).BackgroundImage
+                 Dim img As Bitmap = Find(Of PictureBox)("PictureBox1").BackgroundImage
                  For r As Integer = 0 To rows - 1
                      For c As Integer = 0 To columns - 1
                          Dim pixel As Color = img.GetPixel(1 + c * img.Width \ columns + img.Width \ columns \ 2, 1 + r * img.Height \ rows)
