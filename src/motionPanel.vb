@@ -41,34 +41,47 @@ Public Class motionPanel
     Private Sub setFrame()
         Dim httpObj As WebRequest = HttpWebRequest.Create("http://" & MenuSetting._p1.Split("-")(3) & ":" & MenuSetting._p1.Split("-")(8) & "/cgi-bin/snapshot.cgi?stream=1&loginuse=" & MenuSetting._p1.Split("-")(1) & "&loginpas=" & MenuSetting._p1.Split("-")(2))
         httpObj.Timeout = 500
-        Dim response As WebResponse = httpObj.GetResponse
-        Dim objStream As Stream = response.GetResponseStream()
-        Dim bm As Bitmap = New Bitmap(objStream)
+        Dim response As WebResponse = Nothing
+        Dim objStream As Stream
+        Dim bm As Bitmap
         Try
-
-            If frame IsNot Nothing Then
-                frame.Dispose()
-                frame = Nothing
-                GC.Collect()
-            End If
-
-            frame = New Bitmap(bm)
-        Finally
-            bm.Dispose()
+            response = httpObj.GetResponse
+            objStream = response.GetResponseStream()
+            bm = New Bitmap(objStream)
+        Catch ex As Exception
+            ' No snapshot within the timeout, or no picture in it: the panel goes on without one.
+            If response IsNot Nothing Then response.Close()
+            Exit Sub
         End Try
-        objStream.Dispose()
-        response.Close()
-        httpObj.Abort()
+        ' The frame and the picture belong to the panel's thread.
+        Me.Invoke(Sub()
+                      Try
 
-        If activeGuid IsNot Nothing Then
-            griglia(Integer.Parse(activeGuid.ToCharArray()(0)), Integer.Parse(activeGuid.ToCharArray()(2)), xml1.GetElementsByTagName("MotionDetectAlarm").Item(0).Attributes("BlockConfig").InnerText)
-        End If
+                          If frame IsNot Nothing Then
+                              frame.Dispose()
+                              frame = Nothing
+                              GC.Collect()
+                          End If
+
+                          frame = New Bitmap(bm)
+                      Finally
+                          bm.Dispose()
+                      End Try
+                      objStream.Dispose()
+                      response.Close()
+                      httpObj.Abort()
+
+                      If activeGuid IsNot Nothing Then
+                          griglia(Integer.Parse(activeGuid.ToCharArray()(0)), Integer.Parse(activeGuid.ToCharArray()(2)), xml1.GetElementsByTagName("MotionDetectAlarm").Item(0).Attributes("BlockConfig").InnerText)
+                      End If
+                  End Sub)
     End Sub
 
     Public Sub Button1_Click() Handles Button4.Click
 
 
-        If CInt(TextBox1.Text) < 101 AndAlso CInt(TextBox1.Text) > 0 AndAlso _
+        If IsNumeric(TextBox1.Text) AndAlso IsNumeric(TextBox2.Text) AndAlso IsNumeric(TextBox3.Text) AndAlso IsNumeric(TextBox4.Text) AndAlso _
+            CInt(TextBox1.Text) < 101 AndAlso CInt(TextBox1.Text) > 0 AndAlso _
             CInt(TextBox2.Text) < 101 AndAlso CInt(TextBox2.Text) > 0 AndAlso _
             CInt(TextBox3.Text) < 101 AndAlso CInt(TextBox3.Text) > 0 AndAlso _
             CInt(TextBox4.Text) < 101 AndAlso CInt(TextBox4.Text) > 0 Then
@@ -82,7 +95,8 @@ Public Class motionPanel
             xml1.GetElementsByTagName("MotionDetectAlarm").Item(0).Attributes("Enable").InnerText = ComboBox1.SelectedIndex.ToString()
             xml1.GetElementsByTagName("MotionDetectAlarm").Item(0).Attributes("BlockCount").InnerText = diz.Item(ComboBox2.SelectedItem.ToString())
             xml1.GetElementsByTagName("MotionDetectAlarm").Item(0).Attributes("DayNightSwitch").InnerText = ComboBox3.SelectedIndex.ToString()
-            xml1.GetElementsByTagName("MotionDetectAlarm").Item(0).Attributes("BlockConfig").InnerText = motionBlock
+            ' Blocks that no grid has shown yet stay as the camera has them.
+            xml1.GetElementsByTagName("MotionDetectAlarm").Item(0).Attributes("BlockConfig").InnerText = If(motionBlock, xml1.GetElementsByTagName("MotionDetectAlarm").Item(0).Attributes("BlockConfig").InnerText)
             xml1.GetElementsByTagName("MotionDetectAlarm").Item(0).Attributes("NightStartTime").InnerText = DateTimePicker1.Value.Hour.ToString() & ":" & DateTimePicker1.Value.Minute.ToString() & ":00"
             xml1.GetElementsByTagName("MotionDetectAlarm").Item(0).Attributes("NightEndTime").InnerText = DateTimePicker2.Value.Hour.ToString() & ":" & DateTimePicker2.Value.Minute.ToString() & ":00"
             rispRecv = False
@@ -252,10 +266,13 @@ Public Class motionPanel
                 End If
             Next
         Next
+        gr.Dispose()
 
+        Dim shown As Image = PictureBox1.BackgroundImage
         PictureBox1.BackgroundImageLayout = ImageLayout.Stretch
         PictureBox1.BackgroundImage = img
         PictureBox1.Invalidate()
+        If shown IsNot Nothing AndAlso shown IsNot frame Then shown.Dispose()
 
 
     End Sub
@@ -264,6 +281,8 @@ Public Class motionPanel
 
         Dim tX As Integer
         Dim tY As Integer
+        ' Before the blocks and the snapshot have loaded, there is no grid to click.
+        If motionBlock Is Nothing OrElse frame Is Nothing Then Exit Sub
         tX = motionY * e.X \ PictureBox1.Width
         tY = motionX * e.Y \ PictureBox1.Height
 

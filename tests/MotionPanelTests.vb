@@ -18,6 +18,16 @@ Public Class MotionPanelTests
         Assert.Equal("21:30", Find(Of DateTimePicker)("DateTimePicker1").Value.ToString("HH:mm"))
         Assert.Equal("23:59", Find(Of DateTimePicker)("DateTimePicker2").Value.ToString("HH:mm"))
         Assert.Equal("110000000011", Blocks(4, 3))
+
+        ' The snapshot's grid is drawn on the window's thread.
+        Dim picture As PictureBox = Find(Of PictureBox)("PictureBox1")
+        Dim windowThread As Thread = Nothing
+        Dim drawnOn As Thread = Nothing
+        OnUI(Sub() windowThread = Thread.CurrentThread)
+        AddHandler picture.BackgroundImageChanged, Sub() If picture.BackgroundImage IsNot Nothing Then drawnOn = Thread.CurrentThread
+        Reload()
+        Assert.True(WaitFor(Function() drawnOn IsNot Nothing))
+        Assert.Same(windowThread, drawnOn)
     End Sub
 
     <Fact>
@@ -78,13 +88,15 @@ Public Class MotionPanelTests
         Assert.Equal("100", Find(Of TextBox)("TextBox1").Text)
         Assert.Equal("1", Find(Of TextBox)("TextBox4").Text)
 
-        ' A value outside 1-100 sends nothing.
-        OnUI(Sub()
-                 Find(Of TextBox)("TextBox2").Text = "77"
-                 Find(Of TextBox)("TextBox3").Text = "101"
-                 Find(Of Button)("Button4").PerformClick()
-             End Sub)
-        Assert.Null(Dialog())
+        ' A value outside 1-100, or none, sends nothing.
+        For Each wrong As String In {"101", ""}
+            OnUI(Sub()
+                     Find(Of TextBox)("TextBox2").Text = "77"
+                     Find(Of TextBox)("TextBox3").Text = wrong
+                     Find(Of Button)("Button4").PerformClick()
+                 End Sub)
+            Assert.Null(Dialog())
+        Next
         Reload()
         Assert.Equal("62", Find(Of TextBox)("TextBox2").Text)
 

@@ -17,13 +17,17 @@ Module Running
     Private ui As Thread
     Private window As MenuSetting
 
-    ''' <summary>MenuSetting.Main on a thread of its own; back once the motion panel shows its picture.</summary>
-    Public Function Start() As MenuSetting
+    ''' <summary>
+    ''' MenuSetting.Main on a thread of its own; back once the motion panel shows its config and, for the
+    ''' camera string of the stand-in camera, its picture.
+    ''' </summary>
+    Public Function Start(Optional ByVal cameraString As String = Camera) As MenuSetting
         Dim last As motionPanel = WeTransFunc.motionpanel
-        ui = New Thread(Sub() MenuSetting.Main(New String() {Camera}))
+        ui = New Thread(Sub() MenuSetting.Main(New String() {cameraString}))
         ui.SetApartmentState(ApartmentState.STA)
         ui.Start()
-        WaitFor(Function() WeTransFunc.motionpanel IsNot last AndAlso Find(Of PictureBox)("PictureBox1").BackgroundImage IsNot Nothing)
+        WaitFor(Function() WeTransFunc.motionpanel IsNot last AndAlso Find(Of TextBox)("TextBox1").Text <> "" AndAlso
+                    (cameraString <> Camera OrElse Find(Of PictureBox)("PictureBox1").BackgroundImage IsNot Nothing))
         ' As a user does, on the motion panel's tab.
         window = WeTransFunc.motionpanel.FindForm()
         OnUI(Sub() Find(Of TabControl)("TabControl1", window).SelectedIndex = 2)

@@ -26,4 +26,27 @@ Public Class StartTests
         snapshot.Timeout = 500
         Assert.ThrowsAny(Of WebException)(Function() snapshot.GetResponse())
     End Sub
+
+    <Fact>
+    Public Sub WithoutTheSnapshotAClickOnThePictureDoesNothingAndSalvaKeepsTheBlocks()
+        ' The camera serves its snapshot page at 8081 alone; the camera string names 8082.
+        WeTransFunc.Init()
+        Dim handle As Integer = NETSDKDLL.IP_NET_DVR_Login("127.0.0.1", 8081, "admin", "1234")
+        NETSDKDLL.IP_NET_DVR_SetDVRConfig(handle, 822, 0, Known, Known.Length)
+        Start(Camera.Replace("8081", "8082"))
+        Try
+            Click(10, 10)
+            OnUI(Sub() Find(Of Button)("Button4").PerformClick())
+            Assert.Equal("Parametri salvati", Dialog())
+            Assert.Null(Find(Of PictureBox)("PictureBox1").BackgroundImage)
+        Finally
+            Close()
+        End Try
+        Start()
+        Try
+            Assert.Equal("110000000011", Blocks(4, 3))
+        Finally
+            Close()
+        End Try
+    End Sub
 End Class
