@@ -67,14 +67,14 @@ Public Class motionPanel
                       Finally
                           bm.Dispose()
                       End Try
-                      objStream.Dispose()
-                      response.Close()
-                      httpObj.Abort()
 
                       If activeGuid IsNot Nothing Then
                           griglia(Integer.Parse(activeGuid.ToCharArray()(0)), Integer.Parse(activeGuid.ToCharArray()(2)), xml1.GetElementsByTagName("MotionDetectAlarm").Item(0).Attributes("BlockConfig").InnerText)
                       End If
                   End Sub)
+        objStream.Dispose()
+        response.Close()
+        httpObj.Abort()
     End Sub
 
     Public Sub Button1_Click() Handles Button4.Click
