@@ -33,13 +33,11 @@ Public Class WeTransFunc
             ' Only codes with the top byte clear are handled. A code such as &H01000000 Or 305 is
             ' ignored.
             If (nStateCode And &HFF000000) = 0 Then
-                Dim returnValue As Integer = nStateCode
-                Select Case returnValue
+                Select Case nStateCode
                     Case 223  '-----> OK COMMAND Send
                         flagconf = False 'nel caso serva mettere il flag send=false
                     Case 305  '-----> NetParam
-                        Dim message As String = Marshal.PtrToStringAnsi(pResponse)
-                        netpanel.drawNetParam1(message)
+                        netpanel.drawNetParam1(Marshal.PtrToStringAnsi(pResponse))
                     Case 325  '------> OK RS485 config
                         netpanel.getRisp(1)
                     Case 620  '------> ERR RS485 config
@@ -57,7 +55,7 @@ Public Class WeTransFunc
                         ' While flagconf is set, the next matching reply goes into RespArray as
                         ' (lUser, text) instead of to a panel, and the flag is cleared.
                         If flagconf Then
-                            RespArray = tempResArray.Clone
+                            RespArray = tempResArray
                             flagconf = False
                         Else
                             netpanel.drawNetParam2(Marshal.PtrToStringAnsi(pResponse))
@@ -67,7 +65,7 @@ Public Class WeTransFunc
                         tempResArray.Add(lUser)
                         tempResArray.Add(Marshal.PtrToStringAnsi(pResponse))
                         If flagconf Then
-                            RespArray = tempResArray.Clone
+                            RespArray = tempResArray
                             flagconf = False
                         ElseIf Not vencodePanel Is Nothing Then
                             vencodePanel.setAbility(Marshal.PtrToStringAnsi(pResponse))
@@ -77,14 +75,14 @@ Public Class WeTransFunc
                         Dim tempResArray As New ArrayList
                         tempResArray.Add(lUser)
                         tempResArray.Add(Marshal.PtrToStringAnsi(pResponse))
-                        RespArray = tempResArray.Clone
+                        RespArray = tempResArray
                         flagconf = False
                     Case 501  '------> RTSP risp
                         Dim tempResArray As New ArrayList
                         tempResArray.Add(lUser)
                         tempResArray.Add(Marshal.PtrToStringAnsi(pResponse))
                         If flagconf Then
-                            RespArray = tempResArray.Clone
+                            RespArray = tempResArray
                             flagconf = False
                         ElseIf Not vencodePanel Is Nothing Then
                             vencodePanel.drawVencodeParam(Marshal.PtrToStringAnsi(pResponse))
@@ -123,7 +121,7 @@ Public Class WeTransFunc
 
         End Try
     End Function
-    Public Shared Function OnReadDataCallBack(ByVal lRealHandle As Integer, _
+    Public Shared Function OnRealDataCallBack(ByVal lRealHandle As Integer, _
             ByVal dwDataType As Integer, ByVal pBuffer As IntPtr, _
             ByVal dwBufSize As Integer, ByRef pExtData As FRAME_EXTDATA) As Integer
         Try
@@ -172,7 +170,7 @@ Public Class WeTransFunc
             fstatuscallback = New StatusEventCallBack(AddressOf OnStatusEventCallBack)
             NETSDKDLL.IP_NET_DVR_SetStatusEventCallBack(fstatuscallback, 1)
 
-            fRealDataCallback = New fRealDataCallBack(AddressOf OnReadDataCallBack)
+            fRealDataCallback = New fRealDataCallBack(AddressOf OnRealDataCallBack)
 
             fauxcallback = New AUXResponseCallBack(AddressOf OnauxEventCallBack)
             NETSDKDLL.IP_NET_DVR_SetAUXResponseCallBack(fauxcallback, 1)

@@ -15,7 +15,7 @@ Public Class StartTests
             Assert.NotEqual("", Find(Of TextBox)("TextBox1").Text)
             Assert.NotNull(Find(Of PictureBox)("PictureBox1").BackgroundImage)
             WeTransFunc.nRealDataHandle = 7
-            WeTransFunc.OnReadDataCallBack(7, 0, IntPtr.Zero, 100, New FRAME_EXTDATA())
+            WeTransFunc.OnRealDataCallBack(7, 0, IntPtr.Zero, 100, New FRAME_EXTDATA())
             Assert.NotEmpty(PLAYERDLL.Frames)
         Finally
             Close()

@@ -61,10 +61,10 @@ Public Class WeTransFuncTests
         PLAYERDLL.IP_TPS_ReleaseAll()
         WeTransFunc.nRealDataHandle = 11
         WeTransFunc.nRealDataHandleS = 12
-        WeTransFunc.OnReadDataCallBack(11, 0, IntPtr.Zero, 1000, New FRAME_EXTDATA())
-        WeTransFunc.OnReadDataCallBack(12, 0, IntPtr.Zero, 200, New FRAME_EXTDATA())
-        WeTransFunc.OnReadDataCallBack(11, 2, IntPtr.Zero, 50, New FRAME_EXTDATA())
-        WeTransFunc.OnReadDataCallBack(13, 0, IntPtr.Zero, 50, New FRAME_EXTDATA())
+        WeTransFunc.OnRealDataCallBack(11, 0, IntPtr.Zero, 1000, New FRAME_EXTDATA())
+        WeTransFunc.OnRealDataCallBack(12, 0, IntPtr.Zero, 200, New FRAME_EXTDATA())
+        WeTransFunc.OnRealDataCallBack(11, 2, IntPtr.Zero, 50, New FRAME_EXTDATA())
+        WeTransFunc.OnRealDataCallBack(13, 0, IntPtr.Zero, 50, New FRAME_EXTDATA())
         Assert.Equal({1, 1}, {PLAYERDLL.Frames(1), PLAYERDLL.Frames(2)})
         Assert.Equal({1000, 200}, {PLAYERDLL.Bytes(1), PLAYERDLL.Bytes(2)})
         Assert.Equal(2, PLAYERDLL.Frames.Count)
