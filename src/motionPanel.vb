@@ -8,7 +8,7 @@ Public Class motionPanel
     Private xml1 As New XmlDocument
     Private diz As Dictionary(Of String, String)
     Private frame As Bitmap
-    Private activeGuid As String
+    Private activeGrid As String
     Private rispRecv As Boolean = False
     Private motionX As Integer
     Private motionY As Integer
@@ -68,8 +68,8 @@ Public Class motionPanel
                           bm.Dispose()
                       End Try
 
-                      If activeGuid IsNot Nothing Then
-                          griglia(Integer.Parse(activeGuid.ToCharArray()(0)), Integer.Parse(activeGuid.ToCharArray()(2)), xml1.GetElementsByTagName("MotionDetectAlarm").Item(0).Attributes("BlockConfig").InnerText)
+                      If activeGrid IsNot Nothing Then
+                          griglia(Integer.Parse(activeGrid(0)), Integer.Parse(activeGrid(2)), xml1.GetElementsByTagName("MotionDetectAlarm").Item(0).Attributes("BlockConfig").InnerText)
                       End If
                   End Sub)
         objStream.Dispose()
@@ -77,7 +77,7 @@ Public Class motionPanel
         httpObj.Abort()
     End Sub
 
-    Public Sub Button1_Click() Handles Button4.Click
+    Public Sub Button4_Click() Handles Button4.Click
 
 
         If IsNumeric(TextBox1.Text) AndAlso IsNumeric(TextBox2.Text) AndAlso IsNumeric(TextBox3.Text) AndAlso IsNumeric(TextBox4.Text) AndAlso _
@@ -187,7 +187,7 @@ Public Class motionPanel
             DateTimePicker1.Enabled = False
             DateTimePicker2.Enabled = False
 
-            activeGuid = Nothing
+            activeGrid = Nothing
             PictureBox1.BackgroundImage = frame
             PictureBox1.Invalidate()
         Else
@@ -198,9 +198,9 @@ Public Class motionPanel
             If ComboBox2.SelectedItem Is Nothing Then
                 ComboBox2.SelectedIndex = 0
             End If
-            activeGuid = ComboBox2.SelectedItem.ToString()
+            activeGrid = ComboBox2.SelectedItem.ToString()
             If frame IsNot Nothing Then
-                griglia(Integer.Parse(ComboBox2.SelectedItem.ToString().ToCharArray()(0)), Integer.Parse(ComboBox2.SelectedItem.ToString().ToCharArray()(2)), xml1.GetElementsByTagName("MotionDetectAlarm").Item(0).Attributes("BlockConfig").InnerText)
+                griglia(Integer.Parse(ComboBox2.SelectedItem.ToString()(0)), Integer.Parse(ComboBox2.SelectedItem.ToString()(2)), xml1.GetElementsByTagName("MotionDetectAlarm").Item(0).Attributes("BlockConfig").InnerText)
             End If
 
         End If
@@ -209,10 +209,10 @@ Public Class motionPanel
     End Sub
 
     Private Sub ComboBox2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboBox2.SelectedIndexChanged
-        activeGuid = ComboBox2.SelectedItem.ToString()
+        activeGrid = ComboBox2.SelectedItem.ToString()
 
         If frame IsNot Nothing Then
-            griglia(Integer.Parse(ComboBox2.SelectedItem.ToString().ToCharArray()(0)), Integer.Parse(ComboBox2.SelectedItem.ToString().ToCharArray()(2)), xml1.GetElementsByTagName("MotionDetectAlarm").Item(0).Attributes("BlockConfig").InnerText)
+            griglia(Integer.Parse(ComboBox2.SelectedItem.ToString()(0)), Integer.Parse(ComboBox2.SelectedItem.ToString()(2)), xml1.GetElementsByTagName("MotionDetectAlarm").Item(0).Attributes("BlockConfig").InnerText)
         End If
 
     End Sub
@@ -257,7 +257,7 @@ Public Class motionPanel
 
         For c As Integer = 0 To x - 1
             For cc As Integer = 0 To y - 1
-                If motionBlock.ToCharArray()(c * motionY + cc) = "1" Then
+                If motionBlock(c * motionY + cc) = "1" Then
 
                     gr.DrawRectangle(Pens.Red, New Rectangle(1 + Math.Floor((cc * frame.Width) / y),
                                                              1 + Math.Floor((c * frame.Height) / x),
@@ -290,7 +290,7 @@ Public Class motionPanel
 
         p = tY * motionY + tX
 
-        If motionBlock.ToCharArray()(tY * motionY + tX) = "1" Then
+        If motionBlock(p) = "1" Then
             motionBlock = motionBlock.Remove(p, 1)
             motionBlock = motionBlock.Insert(p, "0")
         Else
