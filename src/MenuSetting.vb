@@ -4,13 +4,13 @@ Public Class MenuSetting
     ''' <summary>
     ''' The camera string: "-"-separated fields, 1 user, 2 password, 3 address and 8 HTTP port.
     ''' </summary>
-    Public Shared _p1 As String
+    Public Shared cameraString As String
 
     <STAThread()> _
     Public Shared Sub Main(ByVal args() As String)
-        _p1 = args(0)
+        cameraString = args(0)
         WeTransFunc.Init()
-        WeTransFunc.nLoginHandle = NETSDKDLL.IP_NET_DVR_Login(_p1.Split("-")(3), CInt(_p1.Split("-")(8)), _p1.Split("-")(1), _p1.Split("-")(2))
+        WeTransFunc.nLoginHandle = NETSDKDLL.IP_NET_DVR_Login(cameraString.Split("-")(3), CInt(cameraString.Split("-")(8)), cameraString.Split("-")(1), cameraString.Split("-")(2))
         Application.Run(New MenuSetting())
     End Sub
 

@@ -39,7 +39,7 @@ Public Class motionPanel
     End Sub
 
     Private Sub setFrame()
-        Dim httpObj As WebRequest = HttpWebRequest.Create("http://" & MenuSetting._p1.Split("-")(3) & ":" & MenuSetting._p1.Split("-")(8) & "/cgi-bin/snapshot.cgi?stream=1&loginuse=" & MenuSetting._p1.Split("-")(1) & "&loginpas=" & MenuSetting._p1.Split("-")(2))
+        Dim httpObj As WebRequest = HttpWebRequest.Create("http://" & MenuSetting.cameraString.Split("-")(3) & ":" & MenuSetting.cameraString.Split("-")(8) & "/cgi-bin/snapshot.cgi?stream=1&loginuse=" & MenuSetting.cameraString.Split("-")(1) & "&loginpas=" & MenuSetting.cameraString.Split("-")(2))
         httpObj.Timeout = 500
         Dim response As WebResponse = Nothing
         Dim objStream As Stream
